@@ -5,7 +5,7 @@ Imports DtmMainLib.GUI
 ''' </summary>
 ''' <remarks></remarks>
 <ComClass(CDtmGUIControl.ClassId, CDtmGUIControl.InterfaceId, CDtmGUIControl.EventsId)> _
-<ComVisible(True)> <ProgId("ha45d301_1_00.CDtmGUIControl")> <Guid(CDtmGUIControl.ClassId)> _
+<ComVisible(True)> <ProgId("ha45d301_1_00.CDtmGUIControl")> _
 Public Class CDtmGUIControl
     Inherits CKrohneActiveXInterface
 

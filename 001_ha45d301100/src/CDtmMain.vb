@@ -11,7 +11,6 @@ Imports System.Reflection
 ''' <remarks></remarks>
 <ComClass(CDtmMain.ClassId, CDtmMain.InterfaceId, CDtmMain.EventsId)> _
 <ComVisible(True)> _
-<Guid(CDtmMain.ClassId)> _
 <ProgId("ha45d301_1_00.CDtmMain")> _
 Public Class CDtmMain
     Inherits CDtmMainPrototypeHART
