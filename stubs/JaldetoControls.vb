@@ -42,10 +42,10 @@ Namespace JALDETO.GUI.Controls
 
         Public Event DataChangedByUser(ByVal Sender As CParameterControl)
 
-        Private ReadOnly m_lblCaption As New Label With {.Dock = DockStyle.Left}
+        Private ReadOnly m_lblCaption As New Label With {.Dock = DockStyle.Fill}
         Private ReadOnly m_lblUnit As New Label With {.Dock = DockStyle.Right}
-        Private ReadOnly m_cboValue As New ComboBox With {.Dock = DockStyle.Fill, .DropDownStyle = ComboBoxStyle.DropDownList}
-        Private ReadOnly m_txtValue As New TextBox With {.Dock = DockStyle.Fill}
+        Private ReadOnly m_cboValue As New ComboBox With {.Dock = DockStyle.Right, .DropDownStyle = ComboBoxStyle.DropDownList}
+        Private ReadOnly m_txtValue As New TextBox With {.Dock = DockStyle.Right}
         Private m_Type As e_ParamType
         Private m_Arg As IFunctionArgument
         Private m_strList As String
@@ -61,10 +61,10 @@ Namespace JALDETO.GUI.Controls
         Public Property DataState() As e_DataState
 
         Public Sub New()
+            Controls.Add(m_lblCaption)
             Controls.Add(m_cboValue)
             Controls.Add(m_txtValue)
             Controls.Add(m_lblUnit)
-            Controls.Add(m_lblCaption)
             AddHandler m_cboValue.SelectedIndexChanged, AddressOf OnUserChange
             AddHandler m_txtValue.TextChanged, AddressOf OnUserChange
         End Sub
@@ -166,9 +166,10 @@ Namespace JALDETO.GUI.Controls
             ArrangeColumns()
         End Sub
 
-        ''' <summary>Caption and unit take Splitter1Pos and Splitter2Pos percent of the width.</summary>
+        ''' <summary>From the right: the unit takes Splitter2Pos and the value Splitter1Pos percent of the width; the caption the rest.</summary>
         Private Sub ArrangeColumns()
-            m_lblCaption.Width = Width * Splitter1Pos \ 100
+            m_cboValue.Width = Width * Splitter1Pos \ 100
+            m_txtValue.Width = m_cboValue.Width
             m_lblUnit.Width = Width * Splitter2Pos \ 100
         End Sub
 

@@ -182,9 +182,9 @@ Public Class FunctionCallsTests
     End Sub
 
     <Theory>
-    <InlineData("en-US", "The connected device type does not fit this DTM.|Invalid device type|OK", "Invalid manufacturer")>
-    <InlineData("de-DE", "Der angeschlossene Gerätetyp passt nicht zu diesem DTM.|Ungültiger Gerätetyp|OK", "Ungültiger Hersteller")>
-    <InlineData("fr-FR", "The connected device type does not fit this DTM.|Invalid device type|OK", "Invalid manufacturer")>
+    <InlineData("en-US", "Invalid device type|The connected device type does not fit this DTM.|OK", "Invalid manufacturer")>
+    <InlineData("de-DE", "Ungültiger Gerätetyp|Der angeschlossene Gerätetyp passt nicht zu diesem DTM.|OK", "Ungültiger Hersteller")>
+    <InlineData("fr-FR", "Invalid device type|The connected device type does not fit this DTM.|OK", "Invalid manufacturer")>
     Public Sub ValidationsShowATranslatedMessageOnAMismatch(ByVal a_strCulture As String, ByVal a_strTypeMessage As String, ByVal a_strManufacturerEntry As String)
         Dim aCulture As CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
         Threading.Thread.CurrentThread.CurrentUICulture = New CultureInfo(a_strCulture)
@@ -195,7 +195,7 @@ Public Class FunctionCallsTests
             Assert.False(Cha45d301_FunctionCalls.DeviceTypeValidation(MakeArgs("type=5", "a=227", "b=228"), m_Env))
             Assert.False(Cha45d301_FunctionCalls.DeviceManufacturerValidation(MakeArgs("manufacturer=5", "a=69", "b=91"), m_Env))
             Assert.Equal(a_strTypeMessage, m_Env.Messages(0))
-            Assert.Contains("|" & a_strManufacturerEntry & "|", m_Env.Messages(1))
+            Assert.StartsWith(a_strManufacturerEntry & "|", m_Env.Messages(1))
         Finally
             Threading.Thread.CurrentThread.CurrentUICulture = aCulture
         End Try

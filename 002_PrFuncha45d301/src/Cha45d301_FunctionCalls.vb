@@ -1694,7 +1694,7 @@ Public Class Cha45d301_FunctionCalls
         'Check if value is within valid range
         If (a_args(0).Value <> a_args(1).DefaultValue) And (a_args(0).Value <> a_args(2).DefaultValue) Then
             IsOk = False
-            a_env.ShowMessage(aTranslator.GetEntry("cap_InvalidDeviceType"), aTranslator.GetEntry("msg_InvalidDeviceType"), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            a_env.ShowMessage(aTranslator.GetEntry("msg_InvalidDeviceType"), aTranslator.GetEntry("cap_InvalidDeviceType"), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End If
 
         Return IsOk
@@ -1713,7 +1713,7 @@ Public Class Cha45d301_FunctionCalls
         'Check if value is within valid range
         If (a_args(0).Value <> a_args(1).DefaultValue) And (a_args(0).Value <> a_args(2).DefaultValue) Then
             IsOk = False
-            a_env.ShowMessage(aTranslator.GetEntry("cap_InvalidManufacturer"), aTranslator.GetEntry("msg_InvalidManufacturer"), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            a_env.ShowMessage(aTranslator.GetEntry("msg_InvalidManufacturer"), aTranslator.GetEntry("cap_InvalidManufacturer"), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End If
 
         Return IsOk
