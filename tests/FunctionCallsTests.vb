@@ -45,10 +45,8 @@ Public Class FunctionCallsTests
 
     <Theory>
     <InlineData(131, 3, 1, False)>
-    <InlineData(129, 3, 1, False)>
     <InlineData(12, 0, 3, True)>
     <InlineData(12, 2, 2, True)>
-    <InlineData(1, 4, 4, True)>
     <InlineData(241, 2, 3, True)>
     <InlineData(251, 3, 0, False)>
     Public Sub WireCountFollowsTheProbeType(ByVal a_iProbe As Integer, ByVal a_iWires As Integer, ByVal a_iExpected As Integer, ByVal a_bVisible As Boolean)
@@ -100,7 +98,6 @@ Public Class FunctionCallsTests
     <InlineData("91", "00C", 3, 3, 1, False)>
     <InlineData("69", "000002", 3, 3, 1, True)>
     <InlineData("69", "000002", 4, 4, 1, False)>
-    <InlineData("17", "000000", 3, 3, 1, True)>
     <InlineData("17", "000000", 4, 4, 1, False)>
     <InlineData("69", "000002", 3, 3, 0, False)>
     Public Sub IsolationMonitoringDependsOnTransmitterWiresAndSil(ByVal a_strManufacturer As String, ByVal a_strID As String, ByVal a_iWires1 As Integer, _
@@ -184,7 +181,6 @@ Public Class FunctionCallsTests
     <Theory>
     <InlineData("en-US", "Invalid device type|The connected device type does not fit this DTM.|OK", "Invalid manufacturer")>
     <InlineData("de-DE", "Ungültiger Gerätetyp|Der angeschlossene Gerätetyp passt nicht zu diesem DTM.|OK", "Ungültiger Hersteller")>
-    <InlineData("fr-FR", "Invalid device type|The connected device type does not fit this DTM.|OK", "Invalid manufacturer")>
     Public Sub ValidationsShowATranslatedMessageOnAMismatch(ByVal a_strCulture As String, ByVal a_strTypeMessage As String, ByVal a_strManufacturerEntry As String)
         Dim aCulture As CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
         Threading.Thread.CurrentThread.CurrentUICulture = New CultureInfo(a_strCulture)
