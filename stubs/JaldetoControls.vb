@@ -46,7 +46,6 @@ Namespace JALDETO.GUI.Controls
         Private ReadOnly m_lblUnit As New Label With {.Dock = DockStyle.Right}
         Private ReadOnly m_cboValue As New ComboBox With {.Dock = DockStyle.Right, .DropDownStyle = ComboBoxStyle.DropDownList}
         Private ReadOnly m_txtValue As New TextBox With {.Dock = DockStyle.Right}
-        Private m_Type As e_ParamType
         Private m_Arg As IFunctionArgument
         Private m_strList As String
         Private m_astrKeys As New List(Of String)
@@ -100,7 +99,7 @@ Namespace JALDETO.GUI.Controls
         ''' <param name="a_strListOrFormat">the dictionary list of a ParamSelect, the format of a ParamString</param>
         Public Sub InitControl(ByVal a_Type As e_ParamType, ByVal a_arg As IFunctionArgument, ByVal a_env As IAppEnvironment, _
                                ByVal a_strConversion As String, ByVal a_strListOrFormat As String)
-            m_Type = a_Type
+            ControlType = a_Type
             m_Arg = a_arg
             m_strList = a_strListOrFormat
             m_cboValue.Visible = (a_Type = e_ParamType.ParamSelect)
@@ -114,8 +113,9 @@ Namespace JALDETO.GUI.Controls
         ''' <summary>The caption from the dictionary entry for the argument's ID, and the list's texts.</summary>
         Public Sub SetLanguage(ByVal a_translator As CJaldetoPrivateGUITranslator)
             If m_Arg Is Nothing Then Return
-            If a_translator.GetEntry(m_Arg.ID) <> m_Arg.ID Then Caption = a_translator.GetEntry(m_Arg.ID)
-            If m_Type <> e_ParamType.ParamSelect Then Return
+            Dim strCaption As String = a_translator.GetEntry(m_Arg.ID)
+            If strCaption <> m_Arg.ID Then Caption = strCaption
+            If ControlType <> e_ParamType.ParamSelect Then Return
             m_bSetByCode = True
             m_cboValue.Items.Clear()
             m_astrKeys.Clear()
@@ -132,13 +132,13 @@ Namespace JALDETO.GUI.Controls
 
         Public Property Value() As String
             Get
-                If m_Type = e_ParamType.ParamString Then Return m_txtValue.Text
+                If ControlType = e_ParamType.ParamString Then Return m_txtValue.Text
                 Return m_strValue
             End Get
             Set(ByVal value As String)
                 m_bSetByCode = True
                 m_strValue = If(value, "")
-                If m_Type = e_ParamType.ParamString Then
+                If ControlType = e_ParamType.ParamString Then
                     m_txtValue.Text = m_strValue
                 Else
                     m_cboValue.SelectedIndex = m_astrKeys.IndexOf(m_strValue)
@@ -156,7 +156,7 @@ Namespace JALDETO.GUI.Controls
         ''' <summary>The text that the control shows for its value.</summary>
         Public ReadOnly Property Proc() As String
             Get
-                If m_Type = e_ParamType.ParamString Then Return m_txtValue.Text
+                If ControlType = e_ParamType.ParamString Then Return m_txtValue.Text
                 Return If(m_cboValue.SelectedIndex >= 0, CStr(m_cboValue.SelectedItem), m_strValue)
             End Get
         End Property

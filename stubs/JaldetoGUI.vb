@@ -69,7 +69,6 @@ Namespace JALDETO.GUI
         Private m_Env As IAppEnvironment
         Private ReadOnly m_Translator As CJaldetoPrivateGUITranslator
         Private ReadOnly m_Device As HART.CHartDevice
-        Private m_bShowErrorDlg As Boolean = True
 
         Public Sub New(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment)
             m_Args = a_args
@@ -109,14 +108,7 @@ Namespace JALDETO.GUI
         End Property
 
         ''' <summary>Whether device errors are also shown in a message box.</summary>
-        Public Property ShowErrorDlg() As Boolean
-            Get
-                Return m_bShowErrorDlg
-            End Get
-            Set(ByVal value As Boolean)
-                m_bShowErrorDlg = value
-            End Set
-        End Property
+        Public Property ShowErrorDlg() As Boolean = True
 
         Public Sub ReadFromDevice(ByVal a_args() As IFunctionArgument)
             CompleteLater(Function() m_Device.Read(a_args))
@@ -134,7 +126,7 @@ Namespace JALDETO.GUI
                                         If aResponse Is Nothing Then
                                             RaiseEvent CommTransactionsFinished()
                                         Else
-                                            If m_bShowErrorDlg Then MessageBox.Show(aResponse.ResponseCodeText, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                            If ShowErrorDlg Then MessageBox.Show(aResponse.ResponseCodeText, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
                                             RaiseEvent CommTransactionsFinishedWithError(aResponse)
                                         End If
                                     End Sub

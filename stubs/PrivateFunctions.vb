@@ -55,47 +55,26 @@ Namespace IKS.DTM.PrivateFunctions
     Public Class CFunctionArgument
         Implements IFunctionArgument
 
-        Private ReadOnly m_strID As String
-        Private ReadOnly m_strDefaultValue As String
-        Private m_strValue As String
-        Private m_Flags As TParameterFlags = TParameterFlags.Visible Or TParameterFlags.Enabled
-
         Public Sub New(ByVal a_strID As String, ByVal a_strDefaultValue As String)
-            m_strID = a_strID
-            m_strDefaultValue = a_strDefaultValue
-            m_strValue = a_strDefaultValue
+            ID = a_strID
+            DefaultValue = a_strDefaultValue
+            Value = a_strDefaultValue
         End Sub
 
         Public ReadOnly Property ID() As String Implements IFunctionArgument.ID
-            Get
-                Return m_strID
-            End Get
-        End Property
-
         Public ReadOnly Property DefaultValue() As String Implements IFunctionArgument.DefaultValue
-            Get
-                Return m_strDefaultValue
-            End Get
-        End Property
-
         Public Property Value() As String Implements IFunctionArgument.Value
-            Get
-                Return m_strValue
-            End Get
-            Set(ByVal value As String)
-                m_strValue = value
-            End Set
-        End Property
+        Public Property ParameterFlags() As TParameterFlags = TParameterFlags.Visible Or TParameterFlags.Enabled Implements IFunctionArgument.ParameterFlags
 
         Public Property DoubleValue() As Double Implements IFunctionArgument.DoubleValue
             Get
                 Dim dValue As Double
-                Double.TryParse(m_strValue, NumberStyles.Float, CultureInfo.InvariantCulture, dValue)
+                Double.TryParse(Value, NumberStyles.Float, CultureInfo.InvariantCulture, dValue)
                 Return dValue
             End Get
             Set(ByVal value As Double)
                 ' 12 digits (a HART float holds 7) drop the rounding noise of a conversion: 33.8, not 33.7999999999999.
-                m_strValue = value.ToString("G12", CultureInfo.InvariantCulture)
+                Me.Value = value.ToString("G12", CultureInfo.InvariantCulture)
             End Set
         End Property
 
@@ -104,16 +83,7 @@ Namespace IKS.DTM.PrivateFunctions
                 Return CInt(DoubleValue)
             End Get
             Set(ByVal value As Integer)
-                m_strValue = value.ToString(CultureInfo.InvariantCulture)
-            End Set
-        End Property
-
-        Public Property ParameterFlags() As TParameterFlags Implements IFunctionArgument.ParameterFlags
-            Get
-                Return m_Flags
-            End Get
-            Set(ByVal value As TParameterFlags)
-                m_Flags = value
+                Me.Value = value.ToString(CultureInfo.InvariantCulture)
             End Set
         End Property
     End Class
@@ -122,22 +92,12 @@ Namespace IKS.DTM.PrivateFunctions
     Public Class CAppEnvironment
         Implements IAppEnvironment
 
-        Private m_CurrentAction As TCurrentAction = TCurrentAction.DTMNoAction
-        Private m_Device As HART.CHartDevice
-
         Public Overridable Function ShowMessage(ByVal a_strText As String, ByVal a_strCaption As String, ByVal a_buttons As MessageBoxButtons, _
                                                 ByVal a_icon As MessageBoxIcon, ByVal a_defaultButton As MessageBoxDefaultButton) As DialogResult Implements IAppEnvironment.ShowMessage
             Return MessageBox.Show(a_strText, a_strCaption, a_buttons, a_icon, a_defaultButton)
         End Function
 
-        Public Property CurrentAction() As TCurrentAction Implements IAppEnvironment.CurrentAction
-            Get
-                Return m_CurrentAction
-            End Get
-            Set(ByVal value As TCurrentAction)
-                m_CurrentAction = value
-            End Set
-        End Property
+        Public Property CurrentAction() As TCurrentAction = TCurrentAction.DTMNoAction Implements IAppEnvironment.CurrentAction
 
         Public ReadOnly Property Language() As String Implements IAppEnvironment.Language
             Get
@@ -147,13 +107,6 @@ Namespace IKS.DTM.PrivateFunctions
 
         ''' <summary>The device that the host is connected to; Nothing offline.</summary>
         Public Property Device() As HART.CHartDevice
-            Get
-                Return m_Device
-            End Get
-            Set(ByVal value As HART.CHartDevice)
-                m_Device = value
-            End Set
-        End Property
     End Class
 
 End Namespace
