@@ -79,7 +79,8 @@ Public Class AccessLevelTests
         ChooseLevel(0, "5678")
         Assert.Equal("Enter a new password:", Find("lbl_PasswordInput").Text)
         Assert.True(aWrite.Enabled)
-        CType(aWrite, Button).PerformClick()
+        ' Enter writes, and is marked as handled.
+        Assert.True(m_Screen.PreProcessMessage(Message.Create(IntPtr.Zero, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)))
         PumpUntil(Function() Acknowledge() <> "")
         Assert.Equal("Access level set to Operator.", Acknowledge())
         Assert.Equal("5678", m_Env.Device.Values("stAccessPasswordSil"))
@@ -93,6 +94,7 @@ Public Class AccessLevelTests
         CType(Find("btn_Write"), Button).PerformClick()
         PumpUntil(Function() Acknowledge() <> "")
         Assert.Equal("In write protect mode", Acknowledge())
+        Assert.Equal("0", m_Args(1).Value)
         Assert.True(Find("btn_AccessLevel").Enabled)
     End Sub
 

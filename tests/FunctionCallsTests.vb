@@ -62,6 +62,9 @@ Public Class FunctionCallsTests
         Assert.True(Cha45d301_FunctionCalls.OnChanged_eProcessQuantityCh(anArgs, m_Env))
         Assert.Equal("LST_G_ULS_TT_ALL_WITHOUT_TEMPERATURE", anArgs(4).Value)
         Assert.Equal(21, anArgs(3).IntValue)
+        anArgs(2).IntValue = 91
+        Cha45d301_FunctionCalls.OnChanged_eProcessQuantityCh(anArgs, m_Env)
+        Assert.Equal("LST_G_ULS_TT_TEMPERATURE", anArgs(4).Value)
 
         anArgs = MakeArgs("t=", "eSensorCorrectionActiveChannel=0", "eProbeTypeTmpChannel=12", "a=0", "b=0", "c=0", "d=0", "e=0", "f=0", "g=0", "h=0")
         Assert.True(Cha45d301_FunctionCalls.OnChanged_eSensorCorrectionActiveChannel(anArgs, m_Env))

@@ -244,6 +244,8 @@ Public Class CSetAccessLevelHart
                 Select Case m_Step
                     Case eMethSteps.WriteAccessLevel, _
                          eMethSteps.ReadbackAccessLevel
+                        ' A failed write leaves the device at the level last read, which is published.
+                        If m_Step = eMethSteps.WriteAccessLevel Then FunctionArguments(1).Value = par_eAccessLevelHart.Value
                         m_Step = eMethSteps.Finish
                         UpdateOperability()
                         RaiseUpdateDataEvent()
@@ -306,7 +308,10 @@ Public Class CSetAccessLevelHart
         ' Enter writes only while the write button is enabled.
         If (btn_Write.Enabled = True) And (keyData = Keys.Enter) Then
             btn_Write.PerformClick()
+            Return True
         End If
+
+        Return MyBase.ProcessCmdKey(msg, keyData)
 
     End Function
 

@@ -348,7 +348,7 @@ Public Class Cha45d301_FunctionCalls
         Dim RTD As Integer
         Dim TC As Integer
 
-        If (aPar_X.IntValue >= G_PROBETYPE_PT100_A003850) AndAlso (aPar_X.IntValue <= G_PROBETYPE_CU10_A004270) Then RTD = 1 Else RTD = 0
+        If (aPar_X.IntValue >= G_PROBETYPE_PT100_A003850) AndAlso (aPar_X.IntValue <= G_PROBETYPE_CU10_A004260) Then RTD = 1 Else RTD = 0
         If (aPar_X.IntValue >= G_PROBETYPE_TC_TYPE_B) AndAlso (aPar_X.IntValue <= G_PROBETYPE_PTx_A003850) Then TC = 1 Else TC = 0
         If (RTD Or TC) Then
             'Temperature Units
