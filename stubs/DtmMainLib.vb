@@ -4,19 +4,13 @@ Namespace DtmMainLib.DtmMain
 
     Public MustInherit Class CDtmMainPrototypeHART
 
-        Private ReadOnly m_strInstallationPath As String
-
         ''' <param name="a_strInstallationPath">the DTM's installation folder</param>
         ''' <param name="a_bOption">taken as the runtime takes it; the stand-in has no use for it</param>
         Public Sub New(ByVal a_strInstallationPath As String, ByVal a_bOption As Boolean)
-            m_strInstallationPath = a_strInstallationPath
+            InstallationPath = a_strInstallationPath
         End Sub
 
         Public ReadOnly Property InstallationPath() As String
-            Get
-                Return m_strInstallationPath
-            End Get
-        End Property
 
         ''' <summary>The runtime's record of this DTM's assembly while it is registered, else Nothing.</summary>
         Public ReadOnly Property RTContext() As String

@@ -37,7 +37,6 @@ Namespace HART
         Public Const RC_WRITE_PROTECTED As Byte = 7
         Public Const RC_ACCESS_DENIED As Byte = 9
 
-        Private ReadOnly m_Values As New Dictionary(Of String, String)
         Private ReadOnly m_strWriteProtectID As String
         Private ReadOnly m_strLevelID As String
         Private ReadOnly m_strPasswordID As String
@@ -48,21 +47,17 @@ Namespace HART
             m_strWriteProtectID = a_strWriteProtectID
             m_strLevelID = a_strLevelID
             m_strPasswordID = a_strPasswordID
-            m_Values(a_strWriteProtectID) = a_strWriteProtect
-            m_Values(a_strLevelID) = a_strLevel
-            m_Values(a_strPasswordID) = a_strPassword
+            Values(a_strWriteProtectID) = a_strWriteProtect
+            Values(a_strLevelID) = a_strLevel
+            Values(a_strPasswordID) = a_strPassword
         End Sub
 
-        Public ReadOnly Property Values() As Dictionary(Of String, String)
-            Get
-                Return m_Values
-            End Get
-        End Property
+        Public ReadOnly Property Values() As New Dictionary(Of String, String)
 
         ''' <summary>Copies the device's values into the arguments with the same IDs.</summary>
         Public Function Read(ByVal a_args() As IFunctionArgument) As CHartResponse
             For Each anArg As IFunctionArgument In a_args
-                If m_Values.ContainsKey(anArg.ID) Then anArg.Value = m_Values(anArg.ID)
+                If Values.ContainsKey(anArg.ID) Then anArg.Value = Values(anArg.ID)
             Next
             Return Nothing
         End Function
@@ -72,7 +67,7 @@ Namespace HART
         ''' keeping or lowering it sets the given password as the new one.
         ''' </summary>
         Public Function Write(ByVal a_args() As IFunctionArgument) As CHartResponse
-            If m_Values(m_strWriteProtectID) = "1" Then Return New CHartResponse(RC_WRITE_PROTECTED, "In write protect mode")
+            If Values(m_strWriteProtectID) = "1" Then Return New CHartResponse(RC_WRITE_PROTECTED, "In write protect mode")
 
             Dim anIncoming As New Dictionary(Of String, String)
             For Each anArg As IFunctionArgument In a_args
@@ -81,12 +76,12 @@ Namespace HART
             If Not anIncoming.ContainsKey(m_strLevelID) Then Return Nothing
 
             Dim strPassword As String = If(anIncoming.ContainsKey(m_strPasswordID), anIncoming(m_strPasswordID), "")
-            If Val(anIncoming(m_strLevelID)) > Val(m_Values(m_strLevelID)) Then
-                If strPassword <> m_Values(m_strPasswordID) Then Return New CHartResponse(RC_ACCESS_DENIED, "Access denied: wrong password")
+            If Val(anIncoming(m_strLevelID)) > Val(Values(m_strLevelID)) Then
+                If strPassword <> Values(m_strPasswordID) Then Return New CHartResponse(RC_ACCESS_DENIED, "Access denied: wrong password")
             Else
-                m_Values(m_strPasswordID) = strPassword
+                Values(m_strPasswordID) = strPassword
             End If
-            m_Values(m_strLevelID) = anIncoming(m_strLevelID)
+            Values(m_strLevelID) = anIncoming(m_strLevelID)
             Return Nothing
         End Function
 

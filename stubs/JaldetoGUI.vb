@@ -67,26 +67,20 @@ Namespace JALDETO.GUI
 
         Private m_Args() As IFunctionArgument
         Private m_Env As IAppEnvironment
-        Private ReadOnly m_Translator As CJaldetoPrivateGUITranslator
-        Private ReadOnly m_Device As HART.CHartDevice
 
         Public Sub New(ByVal a_args() As IFunctionArgument, ByVal a_env As IAppEnvironment)
             m_Args = a_args
             m_Env = a_env
-            m_Translator = New CJaldetoPrivateGUITranslator(a_env, Nothing, True)
+            Translator = New CJaldetoPrivateGUITranslator(a_env, Nothing, True)
             Dim aHost As CAppEnvironment = TryCast(a_env, CAppEnvironment)
-            If aHost IsNot Nothing Then m_Device = aHost.Device
+            If aHost IsNot Nothing Then ICommunication = aHost.Device
         End Sub
 
         Public Sub New()
-            m_Translator = New CJaldetoPrivateGUITranslator(Nothing, Nothing, True)
+            Translator = New CJaldetoPrivateGUITranslator(Nothing, Nothing, True)
         End Sub
 
         Public ReadOnly Property Translator() As CJaldetoPrivateGUITranslator
-            Get
-                Return m_Translator
-            End Get
-        End Property
 
         Public ReadOnly Property FunctionArguments() As IFunctionArgument()
             Get
@@ -102,20 +96,16 @@ Namespace JALDETO.GUI
 
         ''' <summary>The device the host is connected to; Nothing offline.</summary>
         Public ReadOnly Property ICommunication() As HART.CHartDevice
-            Get
-                Return m_Device
-            End Get
-        End Property
 
         ''' <summary>Whether device errors are also shown in a message box.</summary>
         Public Property ShowErrorDlg() As Boolean = True
 
         Public Sub ReadFromDevice(ByVal a_args() As IFunctionArgument)
-            CompleteLater(Function() m_Device.Read(a_args))
+            CompleteLater(Function() ICommunication.Read(a_args))
         End Sub
 
         Public Sub WriteToDevice(ByVal a_args() As IFunctionArgument)
-            CompleteLater(Function() m_Device.Write(a_args))
+            CompleteLater(Function() ICommunication.Write(a_args))
         End Sub
 
         Private Sub CompleteLater(ByVal a_transaction As Func(Of HART.CHartResponse))
@@ -150,7 +140,7 @@ Namespace JALDETO.GUI
         End Function
 
         Public Overridable Sub SetLanguage(ByVal a_strLanguage As String)
-            m_Translator.RunTranslation(a_strLanguage)
+            Translator.RunTranslation(a_strLanguage)
         End Sub
 
     End Class
