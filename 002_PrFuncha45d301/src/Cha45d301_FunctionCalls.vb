@@ -362,7 +362,7 @@ Public Class Cha45d301_FunctionCalls
             'EMF Units
             Return "LST_G_ULS_TT_EMF"
         Else
-            If aPar_Y.IntValue = 0 Then
+            If aPar_Y.IntValue = G_PROCESS_QUANTITY_TEMPERATURE Then
                 Return "LST_G_ULS_TT_TEMPERATURE"
             Else
                 Return "LST_G_ULS_TT_ALL_WITHOUT_TEMPERATURE"
@@ -400,7 +400,7 @@ Public Class Cha45d301_FunctionCalls
                     aPar_dunChannel1_previous.IntValue = G_UNICD_MVOLT
                 End If
             Case G_PROBETYPE_NONE, G_PROBETYPE_SPECIAL
-                If (Par_eProcessQuantityCh.IntValue = 0) Then '0 => Temperature
+                If (Par_eProcessQuantityCh.IntValue = G_PROCESS_QUANTITY_TEMPERATURE) Then
                     If (aPar_dunChannel.IntValue < G_UNICD_CELSIUS) OrElse (aPar_dunChannel.IntValue > G_UNICD_KELVIN) Then
                         aPar_dunChannel.IntValue = G_UNICD_CELSIUS
                         aPar_dunChannel1_previous.IntValue = G_UNICD_CELSIUS
@@ -425,7 +425,7 @@ Public Class Cha45d301_FunctionCalls
         Dim aPar_eProbeTypeTmpChannel_VisibleFlagTmp As IKS.DTM.PrivateFunctions.TParameterFlags
         aPar_eProbeTypeTmpChannel_VisibleFlagTmp = aPar_eProbeTypeTmpChannel.ParameterFlags
 
-        If aPar_write_protect.IntValue = 1 Then
+        If aPar_write_protect.IntValue = G_ON Then
             aPar_eProbeTypeTmpChannel_VisibleFlagTmp = aPar_eProbeTypeTmpChannel_VisibleFlagTmp Or IKS.DTM.PrivateFunctions.TParameterFlags.IsReadOnly       'this parameter is read only
             aPar_eProbeTypeTmpChannel_VisibleFlagTmp = aPar_eProbeTypeTmpChannel_VisibleFlagTmp And Not IKS.DTM.PrivateFunctions.TParameterFlags.Enabled
         Else
@@ -1375,7 +1375,7 @@ Public Class Cha45d301_FunctionCalls
             Dim Par_eProbeTypeTmpChannel2 As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(4)
             Dim Par_flSensorDriftLimit As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(5)
 
-            If Par_eSensorDriftMonitoring.IntValue <> 0 Then
+            If Par_eSensorDriftMonitoring.IntValue <> G_OFF Then
                 Par_eSingleSensorFailureIndication.IntValue = G_OFF
             End If
 
@@ -1407,7 +1407,7 @@ Public Class Cha45d301_FunctionCalls
             Dim Par_eSingleSensorFailureIndication As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(1)
             Dim Par_eSensorDriftMonitoring As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(2)
 
-            If Par_eSingleSensorFailureIndication.IntValue <> 0 Then
+            If Par_eSingleSensorFailureIndication.IntValue <> G_OFF Then
                 Par_eSensorDriftMonitoring.IntValue = G_OFF
             End If
 
@@ -1464,10 +1464,10 @@ Public Class Cha45d301_FunctionCalls
             Dim Par_Calibration_Offset As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(11)
             Dim Par_eChannelErrorClear_Op As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(12)
 
-            If Par_eChannelErrorClear.IntValue <> 1 Then Return True
+            If Par_eChannelErrorClear.IntValue <> ERRCLEAR_START_CLEARING Then Return True
             Par_eChannelErrorClear.IntValue = ERRCLEAR_DONT_START_CLEARING
 
-            If Par_eChannelErrorClear_Op.IntValue <> 1 Then Return True
+            If Par_eChannelErrorClear_Op.IntValue <> ERRCLEAR_START_CLEARING Then Return True
             Par_eChannelErrorClear_Op.IntValue = ERRCLEAR_DONT_START_CLEARING
 
             If (Par_eProbeTypeTmpChannel1.IntValue <> G_PROBETYPE_NONE AndAlso Par_eNumberOfWiresChannel1.IntValue <> G_NUM_WIRES_OFF) Then
@@ -1536,10 +1536,10 @@ Public Class Cha45d301_FunctionCalls
             Dim Par_MsgTrimCorrectInput2Range As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(13)
             Dim Par_eChannelErrorCalculation_Op As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(14)
 
-            If Par_eChannelErrorCalculation.IntValue <> 1 Then Return True
+            If Par_eChannelErrorCalculation.IntValue <> ERRCORR_START_CALCULATION Then Return True
             Par_eChannelErrorCalculation.IntValue = ERRCORR_DONT_START_CALCUALTION
 
-            If Par_eChannelErrorCalculation_Op.IntValue <> 1 Then Return True
+            If Par_eChannelErrorCalculation_Op.IntValue <> ERRCORR_START_CALCULATION Then Return True
             Par_eChannelErrorCalculation_Op.IntValue = ERRCORR_DONT_START_CALCUALTION
 
 
