@@ -343,26 +343,26 @@ Public Class Cha45d301_FunctionCalls
         Return aPar_flSensorDriftLimit
     End Function
 
-    Private Shared Function G_ULS_DUN_CHPROBETYPE(ByVal aPar_X As IKS.DTM.PrivateFunctions.IFunctionArgument, ByVal aPar_Y As IKS.DTM.PrivateFunctions.IFunctionArgument) As String
+    Private Shared Function G_ULS_DUN_CHPROBETYPE(ByVal aPar_eProbeTypeTmpChannel As IKS.DTM.PrivateFunctions.IFunctionArgument, ByVal aPar_eProcessQuantityCh As IKS.DTM.PrivateFunctions.IFunctionArgument) As String
 
         Dim RTD As Integer
         Dim TC As Integer
 
-        If (aPar_X.IntValue >= G_PROBETYPE_PT100_A003850) AndAlso (aPar_X.IntValue <= G_PROBETYPE_CU10_A004260) Then RTD = 1 Else RTD = 0
-        If (aPar_X.IntValue >= G_PROBETYPE_TC_TYPE_B) AndAlso (aPar_X.IntValue <= G_PROBETYPE_PTx_A003850) Then TC = 1 Else TC = 0
+        If (aPar_eProbeTypeTmpChannel.IntValue >= G_PROBETYPE_PT100_A003850) AndAlso (aPar_eProbeTypeTmpChannel.IntValue <= G_PROBETYPE_CU10_A004260) Then RTD = 1 Else RTD = 0
+        If (aPar_eProbeTypeTmpChannel.IntValue >= G_PROBETYPE_TC_TYPE_B) AndAlso (aPar_eProbeTypeTmpChannel.IntValue <= G_PROBETYPE_PTx_A003850) Then TC = 1 Else TC = 0
         If (RTD Or TC) Then
             'Temperature Units
             Return "LST_G_ULS_TT_TEMPERATURE"
 
-        ElseIf (aPar_X.IntValue = G_PROBETYPE_OHMS Or aPar_X.IntValue = G_PROBETYPE_POTENTIOMETER) Then
+        ElseIf (aPar_eProbeTypeTmpChannel.IntValue = G_PROBETYPE_OHMS Or aPar_eProbeTypeTmpChannel.IntValue = G_PROBETYPE_POTENTIOMETER) Then
             'Resistance Units
             Return "LST_G_ULS_TT_RESISTANCE"
 
-        ElseIf (aPar_X.IntValue = G_PROBETYPE_MILLIVOLTS Or aPar_X.IntValue = G_PROBETYPE_VOLTS) Then
+        ElseIf (aPar_eProbeTypeTmpChannel.IntValue = G_PROBETYPE_MILLIVOLTS Or aPar_eProbeTypeTmpChannel.IntValue = G_PROBETYPE_VOLTS) Then
             'EMF Units
             Return "LST_G_ULS_TT_EMF"
         Else
-            If aPar_Y.IntValue = G_PROCESS_QUANTITY_TEMPERATURE Then
+            If aPar_eProcessQuantityCh.IntValue = G_PROCESS_QUANTITY_TEMPERATURE Then
                 Return "LST_G_ULS_TT_TEMPERATURE"
             Else
                 Return "LST_G_ULS_TT_ALL_WITHOUT_TEMPERATURE"
@@ -1097,11 +1097,11 @@ Public Class Cha45d301_FunctionCalls
             Dim Par_eProcessQuantityCh As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(1)
             Dim Par_eProbeTypeTmpChannel As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(2)
             Dim Par_dunChannel As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(3)
-            Dim Par_flPcdfSensorType As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(4)
+            Dim Par_dunChannel_ComboBoxList As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(4)
             Dim Par_dunChannel1_previous As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(5)
 
             '''Relation O)
-            Par_flPcdfSensorType = Update_dunChannel_ComboBoxList(Par_flPcdfSensorType, Par_eProbeTypeTmpChannel, Par_eProcessQuantityCh)
+            Par_dunChannel_ComboBoxList = Update_dunChannel_ComboBoxList(Par_dunChannel_ComboBoxList, Par_eProbeTypeTmpChannel, Par_eProcessQuantityCh)
 
             '''Relation P)
             Par_dunChannel = Update_dunChannel(Par_dunChannel, Par_dunChannel1_previous, Par_eProbeTypeTmpChannel, Par_eProcessQuantityCh)
@@ -1249,9 +1249,9 @@ Public Class Cha45d301_FunctionCalls
             'Getting Actual Value
             Dim Par_eTemperatureUnitType As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(2)
             Dim Par_Prev_uniSystemTemperature As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(3)
-            Dim Par_Inv_flProcessConnection_Diameter_Min As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(4)
-            Dim Par_Inv_flProcessConnection_Diameter_Max As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(5)
-            Dim Par_Inv_flProcessConnection_Diameter_Def As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(6)
+            Dim Par_Inv_flSensorDriftLimit_Min As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(4)
+            Dim Par_Inv_flSensorDriftLimit_Max As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(5)
+            Dim Par_Inv_flSensorDriftLimit_Def As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(6)
             Dim Par_flSensorDriftLimit As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(7)
 
             'Convert Values (using previous value)
@@ -1266,9 +1266,9 @@ Public Class Cha45d301_FunctionCalls
             AdjustTemperatureSpanValues( _
                          Par_eTemperatureUnitType, _
                          Par_flSensorDriftLimit, _
-                         Par_Inv_flProcessConnection_Diameter_Min, _
-                         Par_Inv_flProcessConnection_Diameter_Max, _
-                         Par_Inv_flProcessConnection_Diameter_Def, _
+                         Par_Inv_flSensorDriftLimit_Min, _
+                         Par_Inv_flSensorDriftLimit_Max, _
+                         Par_Inv_flSensorDriftLimit_Def, _
                          Unit_Conversion_aVal_flSensorDriftLimit, _
                          Unit_Conversion_aVal_Prev_uniSystemTemperature _
                          )
@@ -1291,9 +1291,9 @@ Public Class Cha45d301_FunctionCalls
             'Getting Actual Value
             Dim Par_eTemperatureUnitType As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(2)
             Dim Par_Prev_uniSystemTemperature As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(3)
-            Dim Par_Inv_flProcessConnection_Diameter_Min As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(4)
-            Dim Par_Inv_flProcessConnection_Diameter_Max As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(5)
-            Dim Par_Inv_flProcessConnection_Diameter_Def As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(6)
+            Dim Par_Inv_flSensorDriftLimit_Min As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(4)
+            Dim Par_Inv_flSensorDriftLimit_Max As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(5)
+            Dim Par_Inv_flSensorDriftLimit_Def As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(6)
             Dim Par_flSensorDriftLimit As IKS.DTM.PrivateFunctions.IFunctionArgument = a_args(7)
 
             'Convert Values (using previous value)
@@ -1308,9 +1308,9 @@ Public Class Cha45d301_FunctionCalls
             AdjustTemperatureSpanValues( _
                          Par_eTemperatureUnitType, _
                          Par_flSensorDriftLimit, _
-                         Par_Inv_flProcessConnection_Diameter_Min, _
-                         Par_Inv_flProcessConnection_Diameter_Max, _
-                         Par_Inv_flProcessConnection_Diameter_Def, _
+                         Par_Inv_flSensorDriftLimit_Min, _
+                         Par_Inv_flSensorDriftLimit_Max, _
+                         Par_Inv_flSensorDriftLimit_Def, _
                          Unit_Conversion_aVal_flSensorDriftLimit, _
                          Unit_Conversion_aVal_Prev_uniSystemTemperature _
                          )
