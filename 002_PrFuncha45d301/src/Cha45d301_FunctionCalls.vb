@@ -507,14 +507,12 @@ Public Class Cha45d301_FunctionCalls
             Par_MeasurementsAverage_VisibleFlagTmp = Par_MeasurementsAverage_VisibleFlagTmp Or IKS.DTM.PrivateFunctions.TParameterFlags.Visible
             Par_MeasurementsMinimum_VisibleFlagTmp = Par_MeasurementsMinimum_VisibleFlagTmp Or IKS.DTM.PrivateFunctions.TParameterFlags.Visible
             Par_MeasurementsMaximum_VisibleFlagTmp = Par_MeasurementsMaximum_VisibleFlagTmp Or IKS.DTM.PrivateFunctions.TParameterFlags.Visible
-            Par_MeasurementsMaximum_VisibleFlagTmp = Par_MeasurementsMaximum_VisibleFlagTmp Or IKS.DTM.PrivateFunctions.TParameterFlags.Visible
             Par_MeasurementsChannel_1_2_VisibleFlagTmp = Par_MeasurementsChannel_1_2_VisibleFlagTmp Or IKS.DTM.PrivateFunctions.TParameterFlags.Visible
             Par_MeasurementsChannel_2_1_VisibleFlagTmp = Par_MeasurementsChannel_2_1_VisibleFlagTmp Or IKS.DTM.PrivateFunctions.TParameterFlags.Visible
 
         Else
             Par_MeasurementsAverage_VisibleFlagTmp = Par_MeasurementsAverage_VisibleFlagTmp And Not IKS.DTM.PrivateFunctions.TParameterFlags.Visible
             Par_MeasurementsMinimum_VisibleFlagTmp = Par_MeasurementsMinimum_VisibleFlagTmp And Not IKS.DTM.PrivateFunctions.TParameterFlags.Visible
-            Par_MeasurementsMaximum_VisibleFlagTmp = Par_MeasurementsMaximum_VisibleFlagTmp And Not IKS.DTM.PrivateFunctions.TParameterFlags.Visible
             Par_MeasurementsMaximum_VisibleFlagTmp = Par_MeasurementsMaximum_VisibleFlagTmp And Not IKS.DTM.PrivateFunctions.TParameterFlags.Visible
             Par_MeasurementsChannel_1_2_VisibleFlagTmp = Par_MeasurementsChannel_1_2_VisibleFlagTmp And Not IKS.DTM.PrivateFunctions.TParameterFlags.Visible
             Par_MeasurementsChannel_2_1_VisibleFlagTmp = Par_MeasurementsChannel_2_1_VisibleFlagTmp And Not IKS.DTM.PrivateFunctions.TParameterFlags.Visible
@@ -541,9 +539,7 @@ Public Class Cha45d301_FunctionCalls
                 Return False
             End If
         Catch ex As Exception
-            Dim aMessage As String = "Exception: " & ex.Message & Environment.NewLine & "Source:  " & ex.StackTrace
-            Dim aSource As String = CStr(IIf(a_args.Length > 0, a_args(0).Value, ex.Source))
-            a_env.ShowMessage(aMessage, GetTitle(a_args, a_env, "TT51"), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            a_env.ShowMessage("Exception: " & ex.Message & Environment.NewLine & "Source:  " & ex.StackTrace, GetTitle(a_args, a_env, "TT51"), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Return False
         End Try
     End Function
@@ -606,9 +602,7 @@ Public Class Cha45d301_FunctionCalls
             End If
             Return (True)
         Catch ex As Exception
-            Dim aMessage As String = "Exception: " & ex.Message & Environment.NewLine & "Source:  " & ex.StackTrace
-            Dim aSource As String = CStr(IIf(a_args.Length > 0, a_args(0).Value, ex.Source))
-            a_env.ShowMessage(aMessage, GetTitle(a_args, a_env, "TT51"), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            a_env.ShowMessage("Exception: " & ex.Message & Environment.NewLine & "Source:  " & ex.StackTrace, GetTitle(a_args, a_env, "TT51"), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Return False
         End Try
 
