@@ -11,7 +11,7 @@ Public Class CDtmGUIControl
 
 #Region "Public Constants"
     ''' <summary>
-    ''' These identifiers fix the COM identity used by the ComClass and Guid attributes; changing
+    ''' These identifiers fix the COM identity used by the ComClass attribute; changing
     ''' one means hosts registered against the old values no longer find this control.
     ''' </summary>
     Public Const ClassId As String = "6408585F-6E57-48D0-803E-0ACE839BF536"
