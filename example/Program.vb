@@ -2,7 +2,6 @@
 '   Host.exe about | register | unregister
 '   Host.exe call <Function> [--action=<TCurrentAction>] [ID=value ...]
 '   Host.exe access-level [level=N] [password=P] [writeprotect=0|1]
-Imports System.Reflection
 
 Module Program
 

@@ -1,7 +1,6 @@
 ' Stand-in for the DTM runtime's private-function interface (IKS.DTM.PrivateFunctions), which the
 ' runtime hands to every private function, and for the runtime's own side of it: the function
 ' argument and the application environment that the host creates.
-Imports System.Globalization
 
 Namespace IKS.DTM.PrivateFunctions
 

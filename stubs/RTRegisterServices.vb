@@ -1,6 +1,5 @@
 ' Stand-in for the DTM runtime's registration services (IKS.DTM.FDT.Runtime): the runtime's record
 ' of a registered DTM assembly is a plain text file beside that assembly, so it lasts between runs.
-Imports System.Reflection
 
 Namespace IKS.DTM.FDT.Runtime
 

@@ -1,5 +1,4 @@
 ' Job 13: the access-level screen, opened through SetAcessLevelHart against the device stand-in.
-Imports JALDETO.GUI.Controls
 
 Public Class AccessLevelTests
 

@@ -1,7 +1,5 @@
 ' Jobs 1 to 4: the DTM object, its About box, its registration with the runtime and its GUI control,
 ' created by ProgId as the frame creates them.
-Imports System.IO
-Imports System.Reflection
 
 Public Class DtmTests
 

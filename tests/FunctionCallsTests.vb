@@ -1,5 +1,4 @@
 ' Jobs 5 to 12: the private functions of part 002, called as the runtime calls them.
-Imports System.Globalization
 
 Public Class FunctionCallsTests
 
